@@ -1,0 +1,43 @@
+Public Class StartTests
+    Inherits ProgramTest
+
+    <Fact>
+    Public Sub StartShowsSettingsTurnsTimerOnAndAddsStartUpValue()
+        File.WriteAllText(Path.Combine(Folder, "backup.ini"), "/data/mysql" & vbCrLf & "/backups" & vbCrLf & "123:59:59")
+        Dim Seen As String = Nothing
+        Dim Look As New Timer With {.Interval = 100}
+        AddHandler Look.Tick, Sub()
+                                  Look.Stop()
+                                  Dim Main As mysqlbackup.frmMain = Application.OpenForms.OfType(Of mysqlbackup.frmMain)().Single()
+                                  Seen = String.Join("|", Main.txtDBPath.Text, Main.txtBackupPath.Text, Main.dtpAutoTime.Text, Main.chkAuto.Checked, Main.tmrAuto.Enabled, Main.NotifyIcon1.Visible)
+                                  Main.Close()
+                              End Sub
+        Look.Start()
+
+        mysqlbackup.My.MyApplication.Main(New String() {})
+
+        Assert.Equal("/data/mysql|/backups|23:59:59|True|True|True", Seen)
+        Assert.Equal(Folder & "\mysqlbackup.exe", RunValue())
+    End Sub
+
+    <Fact>
+    Public Sub StartWithoutIniShowsDesignerTimeAndKeepsStartUpValue()
+        Registry.LocalMachine.OpenSubKey(RunKey, True).SetValue("mysqlbackup", "/elsewhere/mysqlbackup.exe")
+        Using Main As New mysqlbackup.frmMain
+            Main.Show()
+            Assert.Equal("||10:09:00|False|False", String.Join("|", Main.txtDBPath.Text, Main.txtBackupPath.Text, Main.dtpAutoTime.Text, Main.chkAuto.Checked, Main.tmrAuto.Enabled))
+        End Using
+        Assert.Equal("/elsewhere/mysqlbackup.exe", RunValue())
+    End Sub
+
+    <Fact>
+    Public Sub TimerStaysOffWhenTheSetTimeHasPassed()
+        File.WriteAllText(Path.Combine(Folder, "backup.ini"), "/data/mysql" & vbCrLf & "/backups" & vbCrLf & "100:00:00")
+        Using Main As New mysqlbackup.frmMain
+            Main.Show()
+            Assert.True(Main.chkAuto.Checked)
+            Assert.False(Main.tmrAuto.Enabled)
+        End Using
+    End Sub
+
+End Class
