@@ -40,7 +40,7 @@ Public Class frmMain
         ' -ep drops folder paths from the entries. Each path is quoted so spaces survive.
         ExecCmd = """" & WinRarPath & """ a -ep """ & BackupPath & "\" & RarName & """ """ & My.Application.Info.DirectoryPath & "\Backup"""
 
-        If Shell(ExecCmd, AppWinStyle.Hide) > 0 Then
+        If Shell(ExecCmd, AppWinStyle.Hide, True) = 0 Then
             If My.Computer.FileSystem.FileExists(BackupPath & "\" & RarName) Then
                 MsgBox("备份成功！", MsgBoxStyle.Information, "系统提示")
             Else
@@ -164,7 +164,7 @@ Public Class frmMain
 
     End Sub
 
-    Public Function FormatDate(ByRef DateValue_Renamed) As String
+    Public Function FormatDate(ByVal DateValue_Renamed) As String
         FormatDate = Format(DateValue_Renamed, "yyyyMMdd")
     End Function
 

@@ -9,6 +9,7 @@ Public MustInherit Class ProgramTest
 
     Protected Const RunKey As String = "Software\Microsoft\Windows\CurrentVersion\Run"
     Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Protected ReadOnly Main As New mysqlbackup.frmMain
 
     Shared Sub New()
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()))
@@ -26,11 +27,37 @@ Public MustInherit Class ProgramTest
             .SetValue(mysqlbackup.My.Application, New ApplicationServices.AssemblyInfo(Assembly.LoadFile(Path.Combine(Folder, "mysqlbackup.exe"))))
     End Sub
 
+    ''' <summary>Raises an event as a user's action does, through the control's own On method.</summary>
+    Protected Shared Sub Raise(ByVal Source As Object, ByVal OnMethod As String)
+        Source.GetType().GetMethod(OnMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Source, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Runs Act and answers its message box with OK; gives the box's text, or Nothing.</summary>
+    Protected Shared Function MessageOf(ByVal Act As Action) As String
+        Dim Text As String = Nothing
+        Using Answerer As New Timer With {.Interval = 100}
+            AddHandler Answerer.Tick, Sub()
+                                          For Each Box As Form In Application.OpenForms
+                                              Dim Field As FieldInfo = Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                              If Field IsNot Nothing Then
+                                                  Text = Field.GetValue(Box)
+                                                  Box.Close()
+                                                  Exit For
+                                              End If
+                                          Next
+                                      End Sub
+            Answerer.Start()
+            Act()
+        End Using
+        Return Text
+    End Function
+
     Protected Shared Function RunValue() As Object
         Return Registry.LocalMachine.OpenSubKey(RunKey).GetValue("mysqlbackup")
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Main.Dispose()
         Registry.LocalMachine.OpenSubKey(RunKey, True).DeleteValue("mysqlbackup", False)
         Directory.Delete(Folder, True)
     End Sub

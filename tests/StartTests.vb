@@ -8,9 +8,9 @@ Public Class StartTests
         Dim Look As New Timer With {.Interval = 100}
         AddHandler Look.Tick, Sub()
                                   Look.Stop()
-                                  Dim Main As mysqlbackup.frmMain = Application.OpenForms.OfType(Of mysqlbackup.frmMain)().Single()
-                                  Seen = String.Join("|", Main.txtDBPath.Text, Main.txtBackupPath.Text, Main.dtpAutoTime.Text, Main.chkAuto.Checked, Main.tmrAuto.Enabled, Main.NotifyIcon1.Visible)
-                                  Main.Close()
+                                  Dim Started As mysqlbackup.frmMain = mysqlbackup.My.MyProject.Forms.frmMain
+                                  Seen = String.Join("|", Started.txtDBPath.Text, Started.txtBackupPath.Text, Started.dtpAutoTime.Text, Started.chkAuto.Checked, Started.tmrAuto.Enabled, Started.NotifyIcon1.Visible)
+                                  Started.Close()
                               End Sub
         Look.Start()
 
@@ -23,21 +23,17 @@ Public Class StartTests
     <Fact>
     Public Sub StartWithoutIniShowsDesignerTimeAndKeepsStartUpValue()
         Registry.LocalMachine.OpenSubKey(RunKey, True).SetValue("mysqlbackup", "/elsewhere/mysqlbackup.exe")
-        Using Main As New mysqlbackup.frmMain
-            Main.Show()
-            Assert.Equal("||10:09:00|False|False", String.Join("|", Main.txtDBPath.Text, Main.txtBackupPath.Text, Main.dtpAutoTime.Text, Main.chkAuto.Checked, Main.tmrAuto.Enabled))
-        End Using
+        Main.Show()
+        Assert.Equal("||10:09:00|False|False", String.Join("|", Main.txtDBPath.Text, Main.txtBackupPath.Text, Main.dtpAutoTime.Text, Main.chkAuto.Checked, Main.tmrAuto.Enabled))
         Assert.Equal("/elsewhere/mysqlbackup.exe", RunValue())
     End Sub
 
     <Fact>
     Public Sub TimerStaysOffWhenTheSetTimeHasPassed()
         File.WriteAllText(Path.Combine(Folder, "backup.ini"), "/data/mysql" & vbCrLf & "/backups" & vbCrLf & "100:00:00")
-        Using Main As New mysqlbackup.frmMain
-            Main.Show()
-            Assert.True(Main.chkAuto.Checked)
-            Assert.False(Main.tmrAuto.Enabled)
-        End Using
+        Main.Show()
+        Assert.True(Main.chkAuto.Checked)
+        Assert.False(Main.tmrAuto.Enabled)
     End Sub
 
 End Class
