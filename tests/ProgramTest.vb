@@ -13,7 +13,7 @@ Public MustInherit Class ProgramTest
 
     Shared Sub New()
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()))
-        Process.Start("sh", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/setup-registry.sh""")).WaitForExit()
+        Process.Start("sh", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/setup-registry.sh") & """").WaitForExit()
     End Sub
 
     ''' <summary>
@@ -32,23 +32,25 @@ Public MustInherit Class ProgramTest
         Source.GetType().GetMethod(OnMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Source, New Object() {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Runs Act and answers its message box with OK; gives the box's text, or Nothing.</summary>
-    Protected Shared Function MessageOf(ByVal Act As Action) As String
-        Dim Text As String = Nothing
+    ''' <summary>Runs Act and hands the modal window that it opens to Answer, which closes it.</summary>
+    Protected Shared Sub Answering(ByVal Act As Action, ByVal Answer As Action(Of Form))
         Using Answerer As New Timer With {.Interval = 100}
             AddHandler Answerer.Tick, Sub()
-                                          For Each Box As Form In Application.OpenForms
-                                              Dim Field As FieldInfo = Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                              If Field IsNot Nothing Then
-                                                  Text = Field.GetValue(Box)
-                                                  Box.Close()
-                                                  Exit For
-                                              End If
-                                          Next
+                                          Dim Modal As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(Window) Window.Modal)
+                                          If Modal IsNot Nothing Then Answer(Modal)
                                       End Sub
             Answerer.Start()
             Act()
         End Using
+    End Sub
+
+    ''' <summary>Runs Act and answers its message box with OK; gives the box's text, or Nothing.</summary>
+    Protected Shared Function MessageOf(ByVal Act As Action) As String
+        Dim Text As String = Nothing
+        Answering(Act, Sub(Box)
+                           Text = Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)
+                           Box.Close()
+                       End Sub)
         Return Text
     End Function
 
