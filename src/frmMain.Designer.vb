@@ -118,7 +118,7 @@ Partial Class frmMain
         'dtpAutoTime
         '
         Me.dtpAutoTime.CustomFormat = "HH:mm:ss"
-        Me.dtpAutoTime.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me.dtpAutoTime.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.dtpAutoTime.Location = New System.Drawing.Point(66, 75)
         Me.dtpAutoTime.Name = "dtpAutoTime"
         Me.dtpAutoTime.ShowUpDown = True

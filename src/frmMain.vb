@@ -108,7 +108,6 @@ Public Class frmMain
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim IniText As String, IniContent() As String
-        Dim AutoTime As String
 
         If My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath & "\backup.ini") Then
             '从配置文件中分别取出源路径，目的路径，还有自动备份时间
@@ -123,13 +122,9 @@ Public Class frmMain
         End If
 
         If chkAuto.CheckState = 1 Then
-            '开启自动备份，检测是否到了备份时间，如果还未到时间，则开启计时器
-            AutoTime = Format(Now, "HH:mm:ss")
-            ' The timer starts only if today's set time is still ahead. Starting later skips that
-            ' day's backup.
-            If AutoTime < dtpAutoTime.Text Then
-                tmrAuto.Enabled = True
-            End If
+            '开启自动备份，开启计时器
+            ' The timer starts even if today's set time has passed; the next backup is then tomorrow's.
+            tmrAuto.Enabled = True
         End If
 
         AddRunKey()  '在启动项注册表中添加本程序

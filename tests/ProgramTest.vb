@@ -18,9 +18,11 @@ Public MustInherit Class ProgramTest
 
     ''' <summary>
     ''' My.Application.Info.DirectoryPath is the folder of the entry assembly, and a test host has
-    ''' none, so Info is pointed at a copy of the exe in Folder.
+    ''' none, so Info is pointed at a copy of the exe in Folder. The culture is the program's users'
+    ''' one, whose long time pattern has no leading zero in the hour.
     ''' </summary>
     Protected Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("zh-CN")
         Directory.CreateDirectory(Folder)
         File.Copy(GetType(mysqlbackup.frmMain).Assembly.Location, Path.Combine(Folder, "mysqlbackup.exe"))
         GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", BindingFlags.NonPublic Or BindingFlags.Instance) _

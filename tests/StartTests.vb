@@ -2,8 +2,8 @@ Public Class StartTests
     Inherits ProgramTest
 
     <Fact>
-    Public Sub StartShowsSettingsTurnsTimerOnAndAddsStartUpValue()
-        File.WriteAllText(Path.Combine(Folder, "backup.ini"), "/data/mysql" & vbCrLf & "/backups" & vbCrLf & "123:59:59")
+    Public Sub StartShowsSettingsTurnsTimerOnAfterTheSetTimeAndAddsStartUpValue()
+        File.WriteAllText(Path.Combine(Folder, "backup.ini"), "/data/mysql" & vbCrLf & "/backups" & vbCrLf & "100:00:00")
         Dim Seen As String = Nothing
         Dim Look As New Timer With {.Interval = 100}
         AddHandler Look.Tick, Sub()
@@ -16,7 +16,7 @@ Public Class StartTests
 
         mysqlbackup.My.MyApplication.Main(New String() {})
 
-        Assert.Equal("/data/mysql|/backups|23:59:59|True|True|True", Seen)
+        Assert.Equal("/data/mysql|/backups|00:00:00|True|True|True", Seen)
         Assert.Equal(Folder & "\mysqlbackup.exe", RunValue())
     End Sub
 
@@ -26,14 +26,6 @@ Public Class StartTests
         Main.Show()
         Assert.Equal("||10:09:00|False|False", String.Join("|", Main.txtDBPath.Text, Main.txtBackupPath.Text, Main.dtpAutoTime.Text, Main.chkAuto.Checked, Main.tmrAuto.Enabled))
         Assert.Equal("/elsewhere/mysqlbackup.exe", RunValue())
-    End Sub
-
-    <Fact>
-    Public Sub TimerStaysOffWhenTheSetTimeHasPassed()
-        File.WriteAllText(Path.Combine(Folder, "backup.ini"), "/data/mysql" & vbCrLf & "/backups" & vbCrLf & "100:00:00")
-        Main.Show()
-        Assert.True(Main.chkAuto.Checked)
-        Assert.False(Main.tmrAuto.Enabled)
     End Sub
 
 End Class
