@@ -21,6 +21,7 @@ Public Class frmMain
         MyKey = Registry.LocalMachine
         MyKey = MyKey.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\App Paths\WinRAR.exe", False)
         WinRarPath = MyKey.GetValue("")
+        MyKey.Close()
 
         ' If the key is missing, On Error Resume Next leaves WinRarPath as Nothing, which equals
         ' "" here, so this message still shows.
@@ -65,17 +66,16 @@ Public Class frmMain
             MyKey.SetValue("mysqlbackup", My.Application.Info.DirectoryPath & "\mysqlbackup.exe") '添加启动项
 
         End If
+        MyKey.Close()
 
     End Sub
 
     Private Sub txtDBPath_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDBPath.DoubleClick
-        dlgFold.ShowDialog()
-        txtDBPath.Text = dlgFold.SelectedPath
+        If dlgFold.ShowDialog() = DialogResult.OK Then txtDBPath.Text = dlgFold.SelectedPath
     End Sub
 
     Private Sub txtBackupPath_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBackupPath.DoubleClick
-        dlgFold.ShowDialog()
-        txtBackupPath.Text = dlgFold.SelectedPath
+        If dlgFold.ShowDialog() = DialogResult.OK Then txtBackupPath.Text = dlgFold.SelectedPath
     End Sub
 
     Private Sub cmdSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSave.Click
@@ -170,10 +170,8 @@ Public Class frmMain
         TriggerTime = dtpAutoTime.Text
         NowTime = Format(Now, "HH:mm:ss")
 
-        ' Only the first four characters are compared, the hour and the tens digit of the minutes.
-        ' A set time of 10:09 matches from 10:00 to 10:09, and the timer ticks every minute
-        ' without being stopped.
-        If NowTime.Substring(0, 4) = TriggerTime.Substring(0, 4) Then
+        ' The hour and minute are compared, so the backup runs on the one tick in the set minute.
+        If NowTime.Substring(0, 5) = TriggerTime.Substring(0, 5) Then
             Call Backup()
         End If
 
@@ -202,6 +200,7 @@ Public Class frmMain
         MyKey = Registry.LocalMachine
         MyKey = MyKey.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\App Paths\WinRAR.exe", False)
         WinRarPath = MyKey.GetValue("")
+        MyKey.Close()
 
         RarName = FormatDate(Today) & ".rar"
 
@@ -226,6 +225,7 @@ Public Class frmMain
         If RegStr <> "" Then
             MyKey.DeleteValue("mysqlbackup")
         End If
+        MyKey.Close()
 
     End Sub
 
