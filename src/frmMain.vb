@@ -121,7 +121,7 @@ Public Class frmMain
             chkAuto.CheckState = IniContent(2).Substring(0, 1)
         End If
 
-        If chkAuto.CheckState = 1 Then
+        If chkAuto.CheckState = CheckState.Checked Then
             '开启自动备份，开启计时器
             ' The timer starts even if today's set time has passed; the next backup is then tomorrow's.
             tmrAuto.Enabled = True
