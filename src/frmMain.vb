@@ -159,8 +159,8 @@ Public Class frmMain
 
     End Sub
 
-    Public Function FormatDate(ByVal DateValue_Renamed) As String
-        FormatDate = Format(DateValue_Renamed, "yyyyMMdd")
+    Public Function FormatDate(ByVal DateValue) As String
+        FormatDate = Format(DateValue, "yyyyMMdd")
     End Function
 
     Private Sub tmrAuto_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrAuto.Tick
